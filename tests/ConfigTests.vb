@@ -1,0 +1,21 @@
+Public Class ConfigTests
+
+    <Fact>
+    Public Sub LoadConfigWritesDefaultsThenReadsAnExistingFile()
+        Dim form = Global.WinDME920.My.MyProject.Forms.frmMain
+        Dim path = Global.WinDME920.My.MyProject.Application.Info.DirectoryPath & "/WinDMEconfig.xml"
+        File.Delete(path)
+        Program.Run(form, "LoadConfig")
+        Assert.Contains("<dmeName>Contoso Funktechnik AG</dmeName>", File.ReadAllText(path))
+        Assert.Equal("COM1", form.myCfg.ComPort)
+
+        ' LoadConfig leaves its FileStream to the finalizer, which frees the file for the next write.
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
+        File.WriteAllText(path, "<windmecfg><ComPort>COM3</ComPort><CloseOld>1</CloseOld><dmeName>Leitstelle Nord</dmeName></windmecfg>")
+        Program.Run(form, "LoadConfig")
+        Assert.Equal("Leitstelle Nord", form.myCfg.dmeName)
+        Assert.Equal(1, form.myCfg.CloseOld)
+        Assert.Equal("COM3", form.myCfg.ComPort)
+    End Sub
+End Class
