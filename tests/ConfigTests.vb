@@ -1,8 +1,14 @@
 Public Class ConfigTests
+    Implements IDisposable
+
+    Private ReadOnly form As Global.WinDME920.frmMain = Global.WinDME920.My.MyProject.Forms.frmMain
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        form.Dispose()
+    End Sub
 
     <Fact>
     Public Sub LoadConfigWritesDefaultsThenReadsAnExistingFile()
-        Dim form = Global.WinDME920.My.MyProject.Forms.frmMain
         Dim path = Global.WinDME920.My.MyProject.Application.Info.DirectoryPath & "/WinDMEconfig.xml"
         File.Delete(path)
         Program.Run(form, "LoadConfig")
