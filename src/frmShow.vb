@@ -23,7 +23,7 @@ Public Class frmShow
         End If
         Me.Focus()
         ' Focus goes to the button so Escape reaches Button1_KeyPress and Enter closes at once.
-        Button1.Focus()
+        Me.ActiveControl = Button1
     End Sub
 
     Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
