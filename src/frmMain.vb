@@ -135,6 +135,7 @@ Public Class frmMain
             Dim mySer As New XmlSerializer(GetType(windmecfg))
             Dim myFs As New FileStream(My.Application.Info.DirectoryPath & "\WinDMEconfig.xml", FileMode.Open)
             myCfg = DirectCast(mySer.Deserialize(myFs), windmecfg)
+            myFs.Close()
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
             End

@@ -15,9 +15,6 @@ Public Class ConfigTests
         Assert.Contains("<dmeName>Contoso Funktechnik AG</dmeName>", File.ReadAllText(path))
         Assert.Equal("COM1", form.myCfg.ComPort)
 
-        ' LoadConfig leaves its FileStream to the finalizer, which frees the file for the next write.
-        GC.Collect()
-        GC.WaitForPendingFinalizers()
         File.WriteAllText(path, "<windmecfg><ComPort>COM3</ComPort><CloseOld>1</CloseOld><dmeName>Leitstelle Nord</dmeName></windmecfg>")
         Program.Run(form, "LoadConfig")
         Assert.Equal("Leitstelle Nord", form.myCfg.dmeName)
