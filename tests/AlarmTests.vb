@@ -121,7 +121,8 @@ Public Class AlarmTests
     Public Sub ThePopupClosesOnEscape()
         Receive("12:00" & vbCr & "1234567" & vbCr & "Brand Halle 3" & vbNullChar)
 
-        Process.Start("xdotool", "key Escape").WaitForExit()
+        ' No window manager gives the new window the keyboard, so the key press asks for it first.
+        Process.Start("xdotool", "windowfocus --sync " & Assert.Single(Popups()).Handle.ToString() & " key Escape").WaitForExit()
         PumpWhile(Function() Popups().Any())
 
         Assert.Empty(Popups())
