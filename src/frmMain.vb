@@ -231,11 +231,6 @@ Public Class frmMain
             Dim del As String() = myValue.Split(Chr(13))
 
             If del.Length = 3 Then
-                Dim dalmdata As New DALM
-
-                dalmdata.Zeit = del(0).Trim
-                dalmdata.RicInfo = del(1).Trim
-                dalmdata.Message = del(2).Trim
                 SetText(myValue)
 
             End If
